@@ -57,7 +57,7 @@ Partial Public Class Form1
 
         ' The stored CodePage setting is read as a position in the ecd list, so it is compared
         ' with the number of encodings before use.
-        If CInt(ReadSetting("RESEdit", "ANSI", "CodePage", CStr(defaultcp))) <= Encoding.GetEncodings.Length Then
+        If CInt(ReadSetting("RESEdit", "ANSI", "CodePage", CStr(defaultcp))) < Encoding.GetEncodings.Length Then
             CodePage = CInt(ReadSetting("RESEdit", "ANSI", "CodePage", CStr(defaultcp)))
         Else
             CodePage = defaultcp
@@ -104,7 +104,7 @@ Partial Public Class Form1
         Me.Left = CLng(ReadSetting("RESEdit", "Form", "Left", CStr(Screen.PrimaryScreen.Bounds.Width / 2 - Me.Width / 2)))
         Me.Top = CLng(ReadSetting("RESEdit", "Form", "Top", CStr(Screen.PrimaryScreen.Bounds.Height / 2 - Me.Height / 2)))
 
-        If ReadSetting("RESEdit", "File", "打开", "") <> "" Then cd1.FileName = ReadSetting("RESEdit", "文件", "打开", "")
+        If ReadSetting("RESEdit", "File", "Open", "") <> "" Then cd1.FileName = ReadSetting("RESEdit", "File", "Open", "")
 
         Dim c As String
         If Command() <> "" Then

@@ -156,9 +156,9 @@ Partial Public Class Form1
                                 Else
                                     itm.BackColor = Color.Cornsilk
                                 End If
-                                ' With CurPos 20 and length 3 the text is bytes 21-23, byte 24 is
-                                ' skipped and the next length byte is read at 25.
-                                CurPos = CurPos + TotalByteCount + 1
+                                ' With CurPos 20 and length 3 the text is bytes 21-23, and with
+                                ' the loop step the next length byte is read at 24.
+                                CurPos = CurPos + TotalByteCount
                             End If
                         Next
                     End If
@@ -398,6 +398,48 @@ Partial Public Class Form1
         Next
 
         Return TempStr
+    End Function
+
+    ''' <summary>
+    ''' Names the script of CharLength little-endian 2-byte characters from ByteOffset by the
+    ''' Unicode block of the first character above U+007F: 2D 4E gives "Chinese". Text that is
+    ''' all below U+0080 gives "Latin".
+    ''' </summary>
+    Public Function GetUnicode(ByRef Bindata() As Byte, ByRef ByteOffset As Double, ByRef CharLength As Double) As String
+        On Error Resume Next
+
+        Dim LoopValue As Double
+        Dim CharCode As Long
+
+        For LoopValue = ByteOffset To ByteOffset + CharLength * 2 - 1 Step 2
+            CharCode = HexToLong(GetData(Bindata, LoopValue, 2, True))
+            If CharCode > &H7F Then
+                Select Case CharCode
+                    Case &H80 To &H24F
+                        Return "Latin"
+                    Case &H370 To &H3FF
+                        Return "Greek"
+                    Case &H400 To &H4FF
+                        Return "Cyrillic"
+                    Case &H590 To &H5FF
+                        Return "Hebrew"
+                    Case &H600 To &H6FF
+                        Return "Arabic"
+                    Case &HE00 To &HE7F
+                        Return "Thai"
+                    Case &H3040 To &H30FF
+                        Return "Japanese"
+                    Case &H3400 To &H4DBF, &H4E00 To &H9FFF
+                        Return "Chinese"
+                    Case &HAC00 To &HD7AF
+                        Return "Korean"
+                    Case Else
+                        Return "Unicode"
+                End Select
+            End If
+        Next
+
+        Return "Latin"
     End Function
 
     ''' <summary>

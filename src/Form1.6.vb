@@ -364,7 +364,7 @@ Partial Public Class Form1
     'Sub fired when close menu pressed
     Sub CloseFile()
         If RSCFile <> "" Then
-            WriteSetting("RESEdit", "文件", "打开", RSCFile)
+            WriteSetting("RESEdit", "File", "Open", RSCFile)
         End If
         TextBox1.BackColor = Color.White
         TextBox1.Text = ""
@@ -491,7 +491,7 @@ Partial Public Class Form1
             ListView1.Items(CurId2).Selected = True
             ListView1.Items(CurId2).EnsureVisible()
             CurId2 = CurId2 + 1
-            If CurId2 >= ListView1.Items.Count - 1 Then
+            If CurId2 > ListView1.Items.Count - 1 Then
                 CurId2 = 0
             End If
             'item found flag
