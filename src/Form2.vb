@@ -29,12 +29,12 @@ Partial Public Class Form2
         '
         Me.Label1.Location = New System.Drawing.Point(8, 228)
         Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(420, 40)
+        Me.Label1.Size = New System.Drawing.Size(420, 56)
         Me.Label1.TabIndex = 1
         '
         'Button1
         '
-        Me.Button1.Location = New System.Drawing.Point(272, 272)
+        Me.Button1.Location = New System.Drawing.Point(272, 288)
         Me.Button1.Name = "Button1"
         Me.Button1.Size = New System.Drawing.Size(75, 23)
         Me.Button1.TabIndex = 2
@@ -43,7 +43,7 @@ Partial Public Class Form2
         'Button2
         '
         Me.Button2.DialogResult = System.Windows.Forms.DialogResult.Cancel
-        Me.Button2.Location = New System.Drawing.Point(353, 272)
+        Me.Button2.Location = New System.Drawing.Point(353, 288)
         Me.Button2.Name = "Button2"
         Me.Button2.Size = New System.Drawing.Size(75, 23)
         Me.Button2.TabIndex = 3
@@ -53,7 +53,7 @@ Partial Public Class Form2
         '
         Me.AcceptButton = Me.Button1
         Me.CancelButton = Me.Button2
-        Me.ClientSize = New System.Drawing.Size(436, 303)
+        Me.ClientSize = New System.Drawing.Size(436, 319)
         Me.Controls.Add(Me.ListBox1)
         Me.Controls.Add(Me.Label1)
         Me.Controls.Add(Me.Button1)
