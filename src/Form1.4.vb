@@ -8,9 +8,9 @@ Partial Public Class Form1
     Sub OpenResourceFile(ByVal fname As String)
         Dim TotalData As Long
         Dim itm As ListViewItem
-        ' Any error before label 100 jumps to it, and parsing continues with whatever bytes were
-        ' read; Err is cleared once parsing ends.
-        On Error GoTo 100
+        ' A file that can't be read ends at label 90 with nothing listed; an error while parsing
+        ' jumps to label 100. Err is cleared once parsing ends.
+        On Error GoTo 90
         CloseFile()
         ListView1.Visible = False
         ListView1.Items.Clear()
@@ -40,6 +40,7 @@ Partial Public Class Form1
         Next
         BR.Close()
         FS.Close()
+        On Error GoTo 100
 100:
         ' The last two bytes of the file, read little-endian, give the start of the offset index.
         IndexAddress = HexToDouble(GetData(FBinData, FileLen(fname) - 2, 2, True))
@@ -183,7 +184,7 @@ Partial Public Class Form1
             Dim Str As String
             Dim FindPos, db As Double
             Dim dl As Long
-            Dim StartString As Short
+            Dim StartString As Double
 
             Dim LocalCount As Integer
             For LocalCount = 1 To TotalIndex - 1
@@ -308,6 +309,11 @@ Partial Public Class Form1
         mnSaveAs.Enabled = True
         mnSaveAs2.Enabled = True
         If ListView1.Items.Count <> 0 Then ListView1.Items(0).Selected = True
+        Exit Sub
+90:
+        MsgBox(Err.Description, MsgBoxStyle.Critical, "RESEdit")
+        CloseFile()
+        ListView1.Visible = True
     End Sub
 
     ''' <summary>
@@ -367,18 +373,19 @@ Partial Public Class Form1
         Dim Bt2 As String
         Dim TextCodePage As Integer
 
-        ReDim bBytes(0)
+        ReDim bBytes(ByteLength - 1)
 
 
         TextCodePage = ecd(0, 0, CodePage)
 
 
-        ' Each byte is decoded alone with the code page from ecd.
+        ' The bytes are decoded together with the code page from ecd, so a character of a
+        ' double-byte code page keeps both its bytes.
         For LoopValue = ByteOffset To ByteOffset + ByteLength - 1
-            bBytes(0) = HexToLong(GetData(Bindata, LoopValue, 1, True))
-            Bt2 = System.Text.Encoding.GetEncoding(TextCodePage).GetString(bBytes)
-            tString = tString & Bt2
+            bBytes(LoopValue - ByteOffset) = HexToLong(GetData(Bindata, LoopValue, 1, True))
         Next
+        Bt2 = System.Text.Encoding.GetEncoding(TextCodePage).GetString(bBytes)
+        tString = tString & Bt2
         Return tString
     End Function
 

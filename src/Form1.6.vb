@@ -23,7 +23,7 @@ Partial Public Class Form1
         Dim intBold As Boolean
         Dim intItalic As Boolean
         Dim intUnderline As Boolean
-        Dim intSize As Long
+        Dim intSize As Single
         Dim strFontName As String
         Dim intStrikethrough As Boolean
 
@@ -142,9 +142,10 @@ Partial Public Class Form1
                             Next
                         End If
 
-                        ' On the one-byte platform each character becomes a single byte in the
-                        ' code page chosen through ecd(0, 0, CodePage).
-                        FBinData(BeginPos + CInt(li.SubItems(2).Text)) = CByte(UnicodeToASCII(ecd(0, 0, CodePage), Mid(strStr, BeginPos + 1, 1)))
+                        ' On the one-byte platform the text is encoded in the code page chosen
+                        ' through ecd(0, 0, CodePage), one byte at each position, so a character
+                        ' of a double-byte code page fills two.
+                        FBinData(BeginPos + CInt(li.SubItems(2).Text)) = System.Text.Encoding.GetEncoding(CInt(ecd(0, 0, CodePage))).GetBytes(strStr)(BeginPos)
 
                         enc = System.Text.Encoding.Unicode
                         CatchASCIINo = enc.GetBytes(Mid(strStr, BeginPos + 1, 1))
@@ -243,7 +244,7 @@ Partial Public Class Form1
         ' only set on PlatformID 1, and only when the round trip does not give back the same
         ' character.
         For intI = 1 To Len(strNew)
-            aryByte(0) = CByte(UnicodeToASCII(ecd(0, 0, CodePage), Mid(strNew, intI, 1)))
+            aryByte = System.Text.Encoding.GetEncoding(CodePageNo).GetBytes(Mid(strNew, intI, 1))
             If PlatformID = 1 And Mid$(strNew, intI, 1) <> System.Text.Encoding.GetEncoding(CodePageNo).GetString(aryByte) Then
                 blnWarning = True
             End If

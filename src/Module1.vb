@@ -27,7 +27,7 @@ Module Module1
         If Setting <> "" Then
             ' Each Key becomes its own subkey, and the setting is held in that subkey's unnamed
             ' default value.
-            My.Computer.Registry.CurrentUser.CreateSubKey("Software\CyleNor\" & AppName & "\" & Section & "\" & Key & "\", Microsoft.Win32.RegistryKeyPermissionCheck.ReadWriteSubTree)
+            My.Computer.Registry.CurrentUser.CreateSubKey("Software\CyleNor\" & AppName & "\" & Section & "\" & Key & "\", Microsoft.Win32.RegistryKeyPermissionCheck.ReadWriteSubTree).Close()
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\CyleNor\" & AppName & "\" & Section & "\" & Key, "", Setting)
         End If
         Return True
@@ -37,7 +37,7 @@ Module Module1
         ' a stored empty string all cause DefaultValue to be written back and returned.
         Dim retval As String = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\CyleNor\" & AppName & "\" & Section & "\" & Key, "", DefaultValue)
         If retval = "" Then
-            My.Computer.Registry.CurrentUser.CreateSubKey("Software\CyleNor\" & AppName & "\" & Section & "\" & Key & "\", Microsoft.Win32.RegistryKeyPermissionCheck.ReadWriteSubTree)
+            My.Computer.Registry.CurrentUser.CreateSubKey("Software\CyleNor\" & AppName & "\" & Section & "\" & Key & "\", Microsoft.Win32.RegistryKeyPermissionCheck.ReadWriteSubTree).Close()
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\CyleNor\" & AppName & "\" & Section & "\" & Key, "", DefaultValue)
             retval = DefaultValue
         End If
@@ -60,7 +60,7 @@ esc:
         On Error GoTo out
 
         '/* Remove existing keys for security reasons */
-        My.Computer.Registry.ClassesRoot.DeleteSubKey("HKEY_CLASSES_ROOT\" & Identifier, False)
+        My.Computer.Registry.ClassesRoot.DeleteSubKeyTree(Identifier, False)
         '/* Specify the new keys (Be careful not to change !)*/
         My.Computer.Registry.CurrentUser.CreateSubKey("HKEY_CLASSES_ROOT\" & Identifier, Microsoft.Win32.RegistryKeyPermissionCheck.ReadWriteSubTree)
         My.Computer.Registry.SetValue("HKEY_CLASSES_ROOT\" & Identifier, "", Description, Microsoft.Win32.RegistryValueKind.String)
@@ -99,12 +99,9 @@ out:
         Return duh
     End Function
     Function ASCIIToString(ByVal cp As Integer, ByVal dat() As Byte) As String
-        Dim def As Encoding = Encoding.Default
         Dim ascii As Encoding = Encoding.GetEncoding(cp)
-        ' Bytes are first converted from the system default code page to cp and then decoded as
-        ' cp. When cp is the default, they pass through unchanged.
-        Dim conv As Byte() = Encoding.Convert(def, ascii, dat)
-        Dim rer As String = ascii.GetString(conv)
+        ' The bytes are decoded as cp.
+        Dim rer As String = ascii.GetString(dat)
         Return rer
     End Function
 End Module

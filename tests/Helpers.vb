@@ -111,6 +111,11 @@ Friend Module Helpers
         Return f.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) String.Join("|", Enumerable.Range(1, 5).Select(Function(c) i.SubItems(c).Text))).ToArray()
     End Function
 
+    ''' <summary>The position of a code page in ecd, as CodePage holds it.</summary>
+    Function Position(codePageNumber As String) As Integer
+        Return Enumerable.Range(0, UBound(ecd, 3) + 1).First(Function(i) ecd(0, 0, i) = codePageNumber)
+    End Function
+
     Function Selected(f As Form1) As Integer
         Return f.ListView1.SelectedIndices(0)
     End Function

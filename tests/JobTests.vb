@@ -91,7 +91,8 @@ Public Class JobTests
                 f.Button3.PerformClick()
                 Assert.Equal("xyz", f.ListView1.Items(2).SubItems(1).Text)
                 Assert.Equal(0, Selected(f))
-                ' The default code page here is UTF-8, which has no single byte for é: OK keeps it.
+                ' US-ASCII has no é: OK keeps it.
+                CodePage = Position("20127")
                 Dim warning As String = Nothing
                 OnModal(Sub(d)
                             warning = d.Text
@@ -209,21 +210,33 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Sub CodePage_ChosenInForm2_DecodesTheNextFileAndIsRestored()
+    Sub CodePage_ChosenInForm2_DecodesSubmitsAndSavesTheTextAndIsRestored()
         Run(Sub()
                 Dim f = Shown()
-                Dim cp1252 = Enumerable.Range(0, UBound(ecd, 3) + 1).First(Function(i) ecd(0, 0, i) = "1252")
+                Dim gbk = Position("936")
                 OnModal(Sub(d)
-                            DirectCast(d, Form2).ListBox1.SelectedIndex = cp1252
+                            DirectCast(d, Form2).ListBox1.SelectedIndex = gbk
                             DirectCast(d, Form2).Button1.PerformClick()
                         End Sub)
                 f.mnCodePage.PerformClick()
-                Assert.Equal(ecd(1, 0, cp1252), f.CodePageStatus.Text)
-                f.OpenResourceFile(ResourceFile(False, Bytes(4, "caf", &HE9, &HFF)))
-                Assert.Equal("café", f.ListView1.Items(0).SubItems(1).Text)
+                Assert.Equal(ecd(1, 0, gbk), f.CodePageStatus.Text)
+                ' GBK holds each of these characters in two bytes.
+                Dim InGBK = Function(s As String) Text.Encoding.GetEncoding(936).GetBytes(s)
+                Dim path = ResourceFile(False, Bytes(4, InGBK("中文"), &HFF))
+                f.OpenResourceFile(path)
+                Assert.Equal("中文", f.ListView1.Items(0).SubItems(1).Text)
+                ' A warning would be cancelled, leaving the row as it was.
+                OnModal(Sub(d) d.DialogResult = DialogResult.Cancel)
+                f.TextBox1.Text = "文中"
+                f.Button3.PerformClick()
+                Dim target = IO.Path.ChangeExtension(path, ".r01")
+                f.SaveResourceFile(target)
+                Dim expected = IO.File.ReadAllBytes(path)
+                InGBK("文中").CopyTo(expected, 17)
+                Assert.Equal(expected, IO.File.ReadAllBytes(target))
                 CodePage = 0
                 f = Restart()
-                Assert.Equal(cp1252, CodePage)
+                Assert.Equal(gbk, CodePage)
             End Sub)
     End Sub
 

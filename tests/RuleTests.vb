@@ -63,6 +63,14 @@ Public Class RuleTests
                 f.OpenResourceFile(UnicodeSample())
                 Assert.Equal({"Hi|16|2|Unicode|Latin", "Yo|22|2|Unicode|Latin", "中文|30|2|Unicode|Chinese"}, Rows(f))
                 Assert.Equal(0, PlatformID)
+                ' A resource past 32767 with an AB byte: 中文 at 8012h, the index at 8016h.
+                Dim far = Bytes(New Byte(32783) {}, 2, &HAB, UTF16("中文"), &H10, &H80, &H16, &H80)
+                far(0) = &H16
+                far(1) = &H80
+                Dim path = IO.Path.GetTempFileName()
+                IO.File.WriteAllBytes(path, far)
+                f.OpenResourceFile(path)
+                Assert.Equal({"中文|32786|2|Unicode|Chinese"}, Rows(f))
             End Sub)
     End Sub
 
