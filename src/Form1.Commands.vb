@@ -33,12 +33,11 @@ Partial Public Class Form1
         intSize = ReadSetting("RESEdit", "SysFont", "Size", "8")
         ' Size, then style, then name are applied in turn. Each new Font copies the properties of
         ' the one before it, so the order keeps all three.
-        ListView1.Font = New Font(ListView1.Font.Name, CSng(intSize), ListView1.Font.Style)
+        ListView1.Font = New Font(ListView1.Font.Name, intSize, ListView1.Font.Style)
         intItalic = ReadSetting("RESEdit", "SysFont", "Italic", "False")
         intBold = ReadSetting("RESEdit", "SysFont", "Bold", "False")
 
         'Combine style values
-        fntStyle = Nothing
         ' FontStyle.Regular is 0, so a flag that is turned off adds nothing to the Or.
         fntStyle = (IIf(intBold = True, FontStyle.Bold, FontStyle.Regular)) Or
                     (IIf(intItalic = True, FontStyle.Italic, FontStyle.Regular)) Or
@@ -93,7 +92,7 @@ Partial Public Class Form1
     End Sub
     'Save resouce file
     Sub SaveResourceFile(ByRef fname As String)
-        Dim intMul, Intpos, BeginPos As Double
+        Dim intMul, BeginPos As Double
         Dim i As Long
         Dim lngI As Long
         Dim strdecimalValue As String
@@ -103,9 +102,6 @@ Partial Public Class Form1
         Dim j As Integer
         Dim strStr As String
         Dim li As ListViewItem
-        Dim CatchASCIINo As Byte()
-        Dim strHex1, strHex2 As String
-        Dim enc As System.Text.Encoding
 
         ' PlatformID 1 stores one byte per character. Any other value stores two bytes per
         ' character.
@@ -124,7 +120,6 @@ Partial Public Class Form1
         For Each li In ListView1.Items
             ' Check only checked items include top (category)
             If li.Checked Then
-                Intpos = li.Index + 1
                 lngI = 0
                 ' Each checked entry fills SubItems(3) characters starting at byte offset
                 ' SubItems(2) in FBinData. On PlatformID 1 that is one byte per character,
@@ -146,19 +141,6 @@ Partial Public Class Form1
                         ' through ecd(0, 0, CodePage), one byte at each position, so a character
                         ' of a double-byte code page fills two.
                         FBinData(BeginPos + CInt(li.SubItems(2).Text)) = System.Text.Encoding.GetEncoding(CInt(ecd(0, 0, CodePage))).GetBytes(strStr)(BeginPos)
-
-                        enc = System.Text.Encoding.Unicode
-                        CatchASCIINo = enc.GetBytes(Mid(strStr, BeginPos + 1, 1))
-                        strHex1 = Hex(CatchASCIINo(0))
-                        If Len(strHex1) = 1 Then
-                            strHex1 = "0" & strHex1
-                        End If
-                        strHex2 = Hex(CatchASCIINo(1))
-                        If Len(strHex2) = 1 Then
-                            strHex2 = "0" & strHex2
-                        End If
-                        strHex1 = strHex2 & strHex1
-                        Dim asciiBytes As Byte() = System.Text.Encoding.Convert(System.Text.Encoding.Unicode, System.Text.Encoding.Default, CatchASCIINo)
                     Else
                         strStr = li.SubItems(1).Text
                         If Len(li.SubItems(1).Text) < CInt(li.SubItems(3).Text) Then
@@ -468,8 +450,7 @@ Partial Public Class Form1
         On Error Resume Next
         Dim strAddress As String
         strAddress = "http://update.example"
-        Dim dblShell As Double
-        dblShell = Shell("c:\Program Files\Internet Explorer\IEXPLORE.EXE  " & strAddress, AppWinStyle.NormalFocus, False)
+        Shell("c:\Program Files\Internet Explorer\IEXPLORE.EXE  " & strAddress, AppWinStyle.NormalFocus, False)
     End Sub
     'Show about box
     Private Sub mnAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnAbout.Click

@@ -47,7 +47,6 @@ Partial Public Class Form1
         ' The third index of ecd is the position in the GetEncodings list, not the code page
         ' number. defaultcp holds the position of the system default encoding.
         For Each ei As EncodingInfo In Encoding.GetEncodings()
-            Dim e1 As Encoding = ei.GetEncoding
             ecd(0, 0, i) = CStr(ei.CodePage)
             ecd(0, 1, i) = ei.Name
             ecd(1, 0, i) = ei.DisplayName

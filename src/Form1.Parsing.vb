@@ -19,8 +19,6 @@ Partial Public Class Form1
         Button3.Enabled = False
         TextBox1.BackColor = Color.White
 
-        Dim idnum As Integer = FreeFile()
-
         AppProgress.Value = 0
         AppStatus.Text = "Loading..."
 
@@ -33,10 +31,8 @@ Partial Public Class Form1
         Dim BR As New BinaryReader(FS)
 
         Dim i1 As Integer
-        Dim buf As Byte
         For i1 = 0 To FileLen(fname) - 1
-            buf = BR.ReadByte()
-            FBinData(i1) = buf
+            FBinData(i1) = BR.ReadByte()
         Next
         BR.Close()
         FS.Close()
@@ -183,7 +179,6 @@ Partial Public Class Form1
             Dim FindEnd, EndString As Boolean
             Dim Str As String
             Dim FindPos, db As Double
-            Dim dl As Long
             Dim StartString As Double
 
             Dim LocalCount As Integer
@@ -257,7 +252,6 @@ Partial Public Class Form1
                 End If
 
                 For db = HexToDouble(List1.Items(LocalCount - 1)) To HexToDouble(List1.Items(LocalCount))
-                    dl = db
                     ' On the first position only, jumps straight to the first AB byte.
                     If EndString = True Then
                         EndString = False

@@ -46,12 +46,9 @@ Module Module1
     Public Sub SetIcon()
         ' Any registry error ends the sub silently, and the association result is not used.
         On Error GoTo esc
-        Dim ret As Long
         Dim appN As String
-        Dim retval As Boolean
         appN = My.Application.Info.DirectoryPath & "\" & My.Application.Info.AssemblyName & ".exe"
-        retval = Associate_File(".rsc", appN, "rsc_ext", "Symbian Resource File", "")
-        ret = CType(retval, Integer)
+        Associate_File(".rsc", appN, "rsc_ext", "Symbian Resource File", "")
 esc:
     End Sub
     Function Associate_File(ByRef Extension As String, ByRef Application As String, ByRef Identifier As String, ByRef Description As String, ByRef Icon As String) As Boolean
@@ -91,10 +88,8 @@ out:
         Dim ascii As Encoding = Encoding.GetEncoding(cp)
         Dim asciibytes As Byte() = unicode.GetBytes(txt)
         Dim asciiout As Byte() = Encoding.Convert(unicode, ascii, asciibytes)
-        Dim cout As Integer = 0
         For Each ch As Byte In asciiout
-            duh = asciiout(cout)
-            cout += 1
+            duh = ch
         Next
         Return duh
     End Function
