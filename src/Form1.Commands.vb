@@ -20,29 +20,29 @@ Partial Public Class Form1
     'Sub for change font and style
     Sub ChangeFont()
         Dim fntStyle As FontStyle
-        Dim intBold As Boolean
-        Dim intItalic As Boolean
-        Dim intUnderline As Boolean
-        Dim intSize As Single
+        Dim blnBold As Boolean
+        Dim blnItalic As Boolean
+        Dim blnUnderline As Boolean
+        Dim sngSize As Single
         Dim strFontName As String
-        Dim intStrikethrough As Boolean
+        Dim blnStrikethrough As Boolean
 
         'Get font Information
-        intStrikethrough = ReadSetting("RESEdit", "SysFont", "Strikethrough", "False")
-        intUnderline = ReadSetting("RESEdit", "SysFont", "Underline", "False")
-        intSize = ReadSetting("RESEdit", "SysFont", "Size", "8")
+        blnStrikethrough = ReadSetting("RESEdit", "SysFont", "Strikethrough", "False")
+        blnUnderline = ReadSetting("RESEdit", "SysFont", "Underline", "False")
+        sngSize = ReadSetting("RESEdit", "SysFont", "Size", "8")
         ' Size, then style, then name are applied in turn. Each new Font copies the properties of
         ' the one before it, so the order keeps all three.
-        ListView1.Font = New Font(ListView1.Font.Name, intSize, ListView1.Font.Style)
-        intItalic = ReadSetting("RESEdit", "SysFont", "Italic", "False")
-        intBold = ReadSetting("RESEdit", "SysFont", "Bold", "False")
+        ListView1.Font = New Font(ListView1.Font.Name, sngSize, ListView1.Font.Style)
+        blnItalic = ReadSetting("RESEdit", "SysFont", "Italic", "False")
+        blnBold = ReadSetting("RESEdit", "SysFont", "Bold", "False")
 
         'Combine style values
         ' FontStyle.Regular is 0, so a flag that is turned off adds nothing to the Or.
-        fntStyle = (IIf(intBold = True, FontStyle.Bold, FontStyle.Regular)) Or
-                    (IIf(intItalic = True, FontStyle.Italic, FontStyle.Regular)) Or
-                    (IIf(intUnderline = True, FontStyle.Underline, FontStyle.Regular)) Or
-                    (IIf(intStrikethrough = True, FontStyle.Strikeout, FontStyle.Regular))
+        fntStyle = (IIf(blnBold = True, FontStyle.Bold, FontStyle.Regular)) Or
+                    (IIf(blnItalic = True, FontStyle.Italic, FontStyle.Regular)) Or
+                    (IIf(blnUnderline = True, FontStyle.Underline, FontStyle.Regular)) Or
+                    (IIf(blnStrikethrough = True, FontStyle.Strikeout, FontStyle.Regular))
 
         'Set font style and size to controls
         ListView1.Font = New Font(ListView1.Font, fntStyle)
@@ -470,28 +470,28 @@ Partial Public Class Form1
             ListView1.HideSelection = False
             ' The current match is selected first, and then the search goes on from the next
             ' index.
-            ListView1.Items(CurId2).Selected = True
-            ListView1.Items(CurId2).EnsureVisible()
-            CurId2 = CurId2 + 1
-            If CurId2 > ListView1.Items.Count - 1 Then
-                CurId2 = 0
+            ListView1.Items(FindId).Selected = True
+            ListView1.Items(FindId).EnsureVisible()
+            FindId = FindId + 1
+            If FindId > ListView1.Items.Count - 1 Then
+                FindId = 0
             End If
             'item found flag
             blnMatch = False
             'search for pattern
-            For intI = CurId2 To ListView1.Items.Count - 1
+            For intI = FindId To ListView1.Items.Count - 1
                 If (InStr(ListView1.Items(intI).SubItems(1).Text, TextBox2.Text, CompareMethod.Text) <> 0) Then
                     ListView1.Items(intI).Selected = True
                     ListView1.Items(intI).EnsureVisible()
-                    CurId2 = intI
+                    FindId = intI
                     blnMatch = True
                     Exit For
                 End If
             Next intI
             If blnMatch = False Then
-                ' With no further match CurId2 is set to the last index, so the next press selects
+                ' With no further match FindId is set to the last index, so the next press selects
                 ' that item and then starts again from 0.
-                CurId2 = ListView1.Items.Count - 1
+                FindId = ListView1.Items.Count - 1
             End If
         End If
     End Sub
@@ -509,7 +509,7 @@ Partial Public Class Form1
                 If (InStr(ListView1.Items(intI).SubItems(1).Text, TextBox2.Text, CompareMethod.Text) <> 0) Then
                     ListView1.Items(intI).Selected = True
                     ListView1.Items(intI).EnsureVisible()
-                    CurId2 = intI
+                    FindId = intI
                     Exit For
                 End If
             Next intI

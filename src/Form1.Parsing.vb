@@ -30,9 +30,9 @@ Partial Public Class Form1
         Dim FS As New FileStream(fname, FileMode.Open, FileAccess.Read)
         Dim BR As New BinaryReader(FS)
 
-        Dim i1 As Integer
-        For i1 = 0 To FileLen(fname) - 1
-            FBinData(i1) = BR.ReadByte()
+        Dim BytePos As Integer
+        For BytePos = 0 To FileLen(fname) - 1
+            FBinData(BytePos) = BR.ReadByte()
         Next
         BR.Close()
         FS.Close()
@@ -317,33 +317,33 @@ Partial Public Class Form1
     Public Function HexToDouble(ByRef hexVal As String) As Double
         On Error GoTo 200
 
-        Dim num2 As Double
-        Dim i1 As Long
+        Dim DigitValue As Double
+        Dim CharPos As Long
         HexToDouble = 0
-        For i1 = 1 To Len(hexVal)
-            num2 = 0
+        For CharPos = 1 To Len(hexVal)
+            DigitValue = 0
 
-            If IsNumeric(Mid(hexVal, i1, 1)) = True Then
-                num2 = Mid(hexVal, i1, 1) * 16 ^ CInt(Len(hexVal) - i1)
+            If IsNumeric(Mid(hexVal, CharPos, 1)) = True Then
+                DigitValue = Mid(hexVal, CharPos, 1) * 16 ^ (Len(hexVal) - CharPos)
             Else
-                Select Case UCase(Mid(hexVal, i1, 1))
+                Select Case UCase(Mid(hexVal, CharPos, 1))
                     Case "A"
-                        num2 = 10 * 16 ^ (Len(hexVal) - i1)
+                        DigitValue = 10 * 16 ^ (Len(hexVal) - CharPos)
                     Case "B"
-                        num2 = 11 * 16 ^ (Len(hexVal) - i1)
+                        DigitValue = 11 * 16 ^ (Len(hexVal) - CharPos)
                     Case "C"
-                        num2 = 12 * 16 ^ (Len(hexVal) - i1)
+                        DigitValue = 12 * 16 ^ (Len(hexVal) - CharPos)
                     Case "D"
-                        num2 = 13 * 16 ^ (Len(hexVal) - i1)
+                        DigitValue = 13 * 16 ^ (Len(hexVal) - CharPos)
                     Case "E"
-                        num2 = 14 * 16 ^ (Len(hexVal) - i1)
+                        DigitValue = 14 * 16 ^ (Len(hexVal) - CharPos)
                     Case "F"
-                        num2 = 15 * 16 ^ (Len(hexVal) - i1)
+                        DigitValue = 15 * 16 ^ (Len(hexVal) - CharPos)
                     Case Else
                         Return (0)
                 End Select
             End If
-            HexToDouble += num2
+            HexToDouble += DigitValue
         Next
         Exit Function
 200:
@@ -364,7 +364,7 @@ Partial Public Class Form1
         Dim LoopValue As Double
         Dim tString As String = ""
         Dim bBytes() As Byte
-        Dim Bt2 As String
+        Dim Decoded As String
         Dim TextCodePage As Integer
 
         ReDim bBytes(ByteLength - 1)
@@ -378,8 +378,8 @@ Partial Public Class Form1
         For LoopValue = ByteOffset To ByteOffset + ByteLength - 1
             bBytes(LoopValue - ByteOffset) = HexToLong(GetData(Bindata, LoopValue, 1, True))
         Next
-        Bt2 = System.Text.Encoding.GetEncoding(TextCodePage).GetString(bBytes)
-        tString = tString & Bt2
+        Decoded = System.Text.Encoding.GetEncoding(TextCodePage).GetString(bBytes)
+        tString = tString & Decoded
         Return tString
     End Function
 

@@ -5,7 +5,7 @@ Module Module1
     Public Lid As Integer
     Public RSCFile As String
     Public CurId As Integer
-    Public CurId2 As Integer
+    Public FindId As Integer
     ''' <summary>
     ''' The third dimension is sized from the encodings installed on this machine, so its length can
     ''' differ between systems.
@@ -46,9 +46,9 @@ Module Module1
     Public Sub SetIcon()
         ' Any registry error ends the sub silently, and the association result is not used.
         On Error GoTo esc
-        Dim appN As String
-        appN = My.Application.Info.DirectoryPath & "\" & My.Application.Info.AssemblyName & ".exe"
-        Associate_File(".rsc", appN, "rsc_ext", "Symbian Resource File", "")
+        Dim appPath As String
+        appPath = My.Application.Info.DirectoryPath & "\" & My.Application.Info.AssemblyName & ".exe"
+        Associate_File(".rsc", appPath, "rsc_ext", "Symbian Resource File", "")
 esc:
     End Sub
     Function Associate_File(ByRef Extension As String, ByRef Application As String, ByRef Identifier As String, ByRef Description As String, ByRef Icon As String) As Boolean
@@ -69,12 +69,12 @@ esc:
         My.Computer.Registry.SetValue("HKEY_CLASSES_ROOT\" & Identifier & "\shell", "", "", Microsoft.Win32.RegistryValueKind.String)
         My.Computer.Registry.CurrentUser.CreateSubKey("HKEY_CLASSES_ROOT\" & Identifier & "\shell\open", Microsoft.Win32.RegistryKeyPermissionCheck.ReadWriteSubTree)
         My.Computer.Registry.SetValue("HKEY_CLASSES_ROOT\" & Identifier & "\shell\open", "", "", Microsoft.Win32.RegistryValueKind.String)
-        Dim hosc As String
+        Dim openCommand As String
         ' The quotes keep paths with spaces intact, e.g. "C:\Tools\Editor.exe" "%1".
-        hosc = Chr(34) & Application & Chr(34) & " " & Chr(34) & "%1" & Chr(34)
+        openCommand = Chr(34) & Application & Chr(34) & " " & Chr(34) & "%1" & Chr(34)
         'file command
         My.Computer.Registry.CurrentUser.CreateSubKey("HKEY_CLASSES_ROOT\" & Identifier & "\shell\open\command", Microsoft.Win32.RegistryKeyPermissionCheck.ReadWriteSubTree)
-        My.Computer.Registry.SetValue("HKEY_CLASSES_ROOT\" & Identifier & "\shell\open\command", "", hosc, Microsoft.Win32.RegistryValueKind.String)
+        My.Computer.Registry.SetValue("HKEY_CLASSES_ROOT\" & Identifier & "\shell\open\command", "", openCommand, Microsoft.Win32.RegistryValueKind.String)
 out:
         Return True
     End Function
@@ -83,20 +83,20 @@ out:
     ''' For example, "AB" in code page 1252 gives bytes 65 and 66 and returns 66.
     ''' </summary>
     Function UnicodeToASCII(ByVal cp As Integer, ByVal txt As String) As Integer
-        Dim duh As Integer
+        Dim lastByte As Integer
         Dim unicode As Encoding = Encoding.Unicode
         Dim ascii As Encoding = Encoding.GetEncoding(cp)
-        Dim asciibytes As Byte() = unicode.GetBytes(txt)
-        Dim asciiout As Byte() = Encoding.Convert(unicode, ascii, asciibytes)
+        Dim unicodeBytes As Byte() = unicode.GetBytes(txt)
+        Dim asciiout As Byte() = Encoding.Convert(unicode, ascii, unicodeBytes)
         For Each ch As Byte In asciiout
-            duh = ch
+            lastByte = ch
         Next
-        Return duh
+        Return lastByte
     End Function
     Function ASCIIToString(ByVal cp As Integer, ByVal dat() As Byte) As String
         Dim ascii As Encoding = Encoding.GetEncoding(cp)
         ' The bytes are decoded as cp.
-        Dim rer As String = ascii.GetString(dat)
-        Return rer
+        Dim decoded As String = ascii.GetString(dat)
+        Return decoded
     End Function
 End Module
